@@ -108,11 +108,11 @@ Namespace Haestad.Domain.ModelingObjects.Dynamic
         End Sub
 
         Public Function GetValue(ByVal id As Integer) As Object Implements IField.GetValue
-            Dim rows As New List(Of Object())
-            If m_lists.ContainsKey(String.Format(m_keyFormat, id)) Then
-                rows = m_lists(String.Format(m_keyFormat, id)).ConvertAll(Function(row) CType(row.Clone(), Object()))
+            Dim rows As List(Of Object()) = Nothing
+            If Not m_lists.TryGetValue(String.Format(m_keyFormat, id), rows) Then
+                rows = New List(Of Object())
             End If
-            Return New ListManager(rows, m_columns)
+            Return New ListManager(rows.ConvertAll(Function(row) CType(row.Clone(), Object())), m_columns)
         End Function
 
         Public Sub SetValue(ByVal id As Integer, ByVal value As Object) Implements IEditField.SetValue
@@ -150,10 +150,11 @@ Namespace Haestad.Domain.ModelingObjects.Dynamic
         End Function
 
         Public Function Field(ByVal name As String) As IField Implements IInflowListCollectionFieldListManager.Field, IInflowHydrographListCollectionFieldListManager.Field
-            If Array.IndexOf(m_columns, name) < 0 Then
+            Dim column As Integer = Array.IndexOf(m_columns, name)
+            If column < 0 Then
                 Throw New ArgumentException("No field " & name)
             End If
-            Return New ColumnField(Rows, Array.IndexOf(m_columns, name))
+            Return New ColumnField(Rows, column)
         End Function
     End Class
 
