@@ -75,8 +75,8 @@ Public Class FormHydrographLoadImporter
 
             ' get the extension, based on file type call the 
             ' respective method
-            Dim extension As String = IO.Path.GetExtension(sourceDataFilePath)
-            ' The comparison is case-sensitive, so ".XLS", ".xlsx" or any other extension leaves
+            Dim extension As String = IO.Path.GetExtension(sourceDataFilePath).ToLower()
+            ' The comparison ignores case, so ".xlsx" or any other extension leaves
             ' isRead False and the import fails.
             If extension = ".xls" Then
                 ' EXCEL file 
@@ -104,57 +104,59 @@ Public Class FormHydrographLoadImporter
         ' A disposed options form after the dialog returns is treated as failure, and nothing is
         ' read.
         If Not excelOptionsForm.IsDisposed Then
-            Dim data As Object()
-            data = excelOptionsForm.ReadData(ProgressBarImport)
-            ' Cleared before each read so that a repeated import does not merge rows from an
-            ' earlier file.
-            NodeCollection.Clear()
-            For Each row As Object() In data
-                StoreHydrographData(row)
-            Next
+            Try
+                Dim data As Object()
+                data = excelOptionsForm.ReadData(ProgressBarImport)
+                ' Cleared before each read so that a repeated import does not merge rows from an
+                ' earlier file.
+                NodeCollection.Clear()
+                For Each row As Object() In data
+                    StoreHydrographData(row)
+                Next
+            Finally
+                excelOptionsForm.CloseExcel()
+                excelOptionsForm.Close()
+                excelOptionsForm.Dispose()
+            End Try
         Else
             Return False
         End If
-        excelOptionsForm.CloseExcel()
-        excelOptionsForm.Close()
-        excelOptionsForm.Dispose()
         Return True
     End Function
 
     ' Read CSV files
     Private Function ReadCsvFile() As Boolean
         Try
-            Dim reader As StreamReader = New StreamReader(sourceDataFilePath)
-            ' Passing a String where a Char is expected uses only its first character, so this
-            ' splits at the carriage return alone: "h\r\nA,1,0,2" gives "h" and "\nA,1,0,2". The
-            ' line feed left at the start of each label is trimmed in StoreHydrographData.
-            Dim lines As Object() = reader.ReadToEnd.Split(Environment.NewLine)
-            Dim length As Integer = lines.Length
+            Using reader As StreamReader = New StreamReader(sourceDataFilePath)
+                ' Passing a String where a Char is expected uses only its first character, so this
+                ' splits at the carriage return alone: "h\r\nA,1,0,2" gives "h" and "\nA,1,0,2". The
+                ' line feed left at the start of each label is trimmed in StoreHydrographData.
+                Dim lines As Object() = reader.ReadToEnd.Split(Environment.NewLine)
+                Dim length As Integer = lines.Length
 
-            ' set progress bar
-            ProgressBarImport.Maximum = length - 1
-            ProgressBarImport.Minimum = 0
+                ' set progress bar
+                ProgressBarImport.Maximum = length - 1
+                ProgressBarImport.Minimum = 0
 
-            ' create hydrograph collection. 
-            ' NOTE: lines(0) is read has headers of file
-            NodeCollection.Clear()
-            Dim i As Integer
-            ' Starts at 1 because lines(0) holds the headers.
-            For i = 1 To length - 1
-                ' get line and split the string components
-                ' store it into the list
-                Dim row As Object()
-                row = lines(i).Split(",")
-                ' Rows without exactly four fields, such as a trailing blank line, are skipped
-                ' without notice.
-                If row.Length = 4 Then
-                    StoreHydrographData(row)
-                End If
-                ProgressBarImport.Value = CType(i, Integer)
-            Next
+                ' create hydrograph collection. 
+                ' NOTE: lines(0) is read has headers of file
+                NodeCollection.Clear()
+                Dim i As Integer
+                ' Starts at 1 because lines(0) holds the headers.
+                For i = 1 To length - 1
+                    ' get line and split the string components
+                    ' store it into the list
+                    Dim row As Object()
+                    row = lines(i).Split(",")
+                    ' Rows without exactly four fields, such as a trailing blank line, are skipped
+                    ' without notice.
+                    If row.Length = 4 Then
+                        StoreHydrographData(row)
+                    End If
+                    ProgressBarImport.Value = CType(i, Integer)
+                Next
 
-            reader.Close()
-            reader.Dispose()
+            End Using
 
         Catch ex As Exception
             Return False
