@@ -226,7 +226,7 @@ Public Class FormHydrographLoadImporter
                 ' is written.
                 If isCorrectID(nodeIDs, item.Key) Then
                     index = nodeIDs(0)
-                    Dim inflowField As IInflowListCollectionField = CType(DomaineElementManager(index).DomainElementField( _
+                    Dim inflowField As IInflowListCollectionField = CType(DomainElementManager(index).DomainElementField( _
                                             "InflowList", _
                                             "InfiltrationAndInflow"), _
                                             IInflowListCollectionField)
@@ -312,7 +312,7 @@ Public Class FormHydrographLoadImporter
     ''' The element type is looked up first so that the field comes from the manager for that
     ''' element's type.
     ''' </summary>
-    Private Function DomaineElementManager(ByVal id As Integer) As IDomainElementManager
+    Private Function DomainElementManager(ByVal id As Integer) As IDomainElementManager
         Dim elementTypeID As Integer = HydraulicModel.DomainDataSet.DomainElementTypeID(id)
         Return CType(HydraulicModel.DomainDataSet.DomainElementManager(elementTypeID), _
                                 IDomainElementManager)
@@ -343,8 +343,8 @@ Public Class FormHydrographLoadImporter
         model.Dispose()
     End Sub
 
-    ' OPen CSV file
-    Private Sub ButtonBrowseCSV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    ' Open CSV or Excel data file
+    Private Sub ButtonBrowseData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                             Handles ButtonBrowseData.Click
 
         Dim data As New OpenFileDialog()

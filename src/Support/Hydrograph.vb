@@ -7,14 +7,14 @@ Public Class Hydrograph
     Implements ICollection(Of HydrographItem)
 
     Dim m_index As Integer
-    Protected m_hyrdograpItems As List(Of HydrographItem)
+    Protected m_hydrographItems As List(Of HydrographItem)
 
     ''' <summary>
     ''' The index is fixed here and is the value HydrographCollector.Element matches on.
     ''' </summary>
     Public Sub New(ByVal index As Integer)
         m_index = index
-        m_hyrdograpItems = New List(Of HydrographItem)
+        m_hydrographItems = New List(Of HydrographItem)
     End Sub
 
 
@@ -31,20 +31,20 @@ Public Class Hydrograph
     ''' </summary>
     Public ReadOnly Property HydrographItems() As List(Of HydrographItem)
         Get
-            Return m_hyrdograpItems
+            Return m_hydrographItems
         End Get
     End Property
 
     Public Sub Add(ByVal item As HydrographItem) Implements System.Collections.Generic.ICollection(Of HydrographItem).Add
-        m_hyrdograpItems.Add(item)
+        m_hydrographItems.Add(item)
     End Sub
 
     Public Sub Clear() Implements System.Collections.Generic.ICollection(Of HydrographItem).Clear
-        m_hyrdograpItems.Clear()
+        m_hydrographItems.Clear()
     End Sub
 
     Public Function Contains(ByVal item As HydrographItem) As Boolean Implements System.Collections.Generic.ICollection(Of HydrographItem).Contains
-        Return m_hyrdograpItems.Contains(item)
+        Return m_hydrographItems.Contains(item)
     End Function
 
     Public Sub CopyTo(ByVal array() As HydrographItem, ByVal arrayIndex As Integer) Implements System.Collections.Generic.ICollection(Of HydrographItem).CopyTo
@@ -53,7 +53,7 @@ Public Class Hydrograph
 
     Public ReadOnly Property Count() As Integer Implements System.Collections.Generic.ICollection(Of HydrographItem).Count
         Get
-            Return m_hyrdograpItems.Count
+            Return m_hydrographItems.Count
         End Get
     End Property
 
@@ -69,11 +69,11 @@ Public Class Hydrograph
 
     Public Function GetEnumerator() As IEnumerator(Of HydrographItem) Implements System.Collections.Generic.IEnumerable(Of HydrographItem).GetEnumerator
         ' Any change to the items while enumerating makes the next step throw.
-        Return m_hyrdograpItems.GetEnumerator
+        Return m_hydrographItems.GetEnumerator
     End Function
 
     Function GetEnumerator1() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-        Return m_hyrdograpItems.GetEnumerator
+        Return m_hydrographItems.GetEnumerator
     End Function
 End Class
 End Namespace
