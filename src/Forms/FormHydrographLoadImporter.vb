@@ -153,7 +153,7 @@ Public Class FormHydrographLoadImporter
                     If row.Length = 4 Then
                         StoreHydrographData(row)
                     End If
-                    ProgressBarImport.Value = CType(i, Integer)
+                    ProgressBarImport.Value = i
                 Next
 
             End Using
@@ -175,7 +175,7 @@ Public Class FormHydrographLoadImporter
         ' get ID
         Dim label As String
         ' Removes the line feed left before the label by the CSV split.
-        label = CType((CType(data(0), String)).Trim(Convert.ToChar(&HA)), String)
+        label = CType(data(0), String).Trim(ControlChars.Lf)
         ' item
         Dim item As HydrographItem
         ' Time is taken as minutes and flow as cfs, matching the working units set in
@@ -235,10 +235,8 @@ Public Class FormHydrographLoadImporter
                     ' lookups fail and the import stops.
                     Dim inflowTypeField As IEditField = CType(inflowManager.Field("InflowType"), IEditField)
                     Dim hydrographField As IField = inflowManager.Field("HydrographLoadType_HydrographIndex")
-                    Dim collector As HydrographCollector
-                    collector = item.Value
 
-                    For Each currentHydrograph As Hydrograph In collector
+                    For Each currentHydrograph As Hydrograph In item.Value
                         ' data
                         Dim row As Integer
                         ' Each hydrograph gets its own new inflow row. The row's own hydrograph
@@ -384,7 +382,7 @@ Public Class FormHydrographLoadImporter
         If Not (HydraulicModel.DataSource Is Nothing) Then
             ' The property creates a model if none exists, so closing without opening a model only
             ' checks an empty data source.
-            CType(HydraulicModel.DataSource, Haestad.Domain.ModelingObjects.Dynamic.DynamicDataSource).Close()
+            HydraulicModel.DataSource.Close()
         End If
     End Sub
 #End Region
